@@ -221,7 +221,7 @@ Public Class Form1
             '裁切前
             bitmapImage = New Bitmap(moNewBitmap)
             '裁切後圖片
-            moNewBitmap1 = bitmapImage.Clone(rect, System.Drawing.Imaging.PixelFormat.Format64bppArgb)
+            moNewBitmap1 = bitmapImage.Clone(rect, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
 
             '指定顯示在畫板的位置
             moGraphics = Graphics.FromImage(moNewBitmap)
@@ -236,7 +236,7 @@ Public Class Form1
         End If
 
         'moNewBitmap1 的大小和 moNewBitmap 一樣
-        moNewBitmap1 = New Bitmap(CInt(oSTempImage.Width), CInt(oSTempImage.Height), Imaging.PixelFormat.Format64bppPArgb)
+        moNewBitmap1 = New Bitmap(CInt(oSTempImage.Width), CInt(oSTempImage.Height), Imaging.PixelFormat.Format32bppPArgb)
         moGraphics2 = Graphics.FromImage(moNewBitmap1)
 
         rect = New Rectangle(0, 0, oSTempImage.Width, oSTempImage.Height)
