@@ -27,6 +27,11 @@ Public Class ProFile
            (ByVal lpApplicationName As String, ByVal lpKeyName As String, _
             ByVal lpString As String, ByVal lpFileName As String) As Integer
 
+    '刪除 Key 或 Section 用：以 LPStr 傳入，Nothing 才會傳成 Null
+    Private Declare Function WritePrivateProfileStringNull Lib "Kernel32" Alias "WritePrivateProfileStringA" _
+           (ByVal lpApplicationName As String, <MarshalAs(UnmanagedType.LPStr)> ByVal lpKeyName As String, _
+            <MarshalAs(UnmanagedType.LPStr)> ByVal lpString As String, ByVal lpFileName As String) As Integer
+
     '讀取 ini 檔案中所有的資料
     Private Declare Function GetPrivateProfileString Lib "Kernel32" Alias "GetPrivateProfileStringA" _
             (ByVal Section As String, _
@@ -65,7 +70,11 @@ Public Class ProFile
 
         ' The API also accepts Nothing as KeyWord, which deletes the whole section, or as Value,
         ' which deletes the key. The return value is not used.
-        Ret = WritePrivateProfileString(Section, KeyWord, Value, FileName)
+        If KeyWord Is Nothing Or Value Is Nothing Then
+            Ret = WritePrivateProfileStringNull(Section, KeyWord, Value, FileName)
+        Else
+            Ret = WritePrivateProfileString(Section, KeyWord, Value, FileName)
+        End If
     End Sub
 #End Region
 
