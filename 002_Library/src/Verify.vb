@@ -31,7 +31,7 @@ Public Class Verify
         If Value = "" Then Return ""
         Select Case checkType
             Case IDType.身份證字號 : Return IDNumber(Value)
-            Case IDType.公司統一編號
+            Case IDType.公司統一編號 : Return CompanyID(Value)
             Case IDType.電話號碼 : Return TelOrFax(Value, "電話號碼")
             Case IDType.傳真號碼 : Return TelOrFax(Value, "傳真號碼")
             Case IDType.電子郵件 : Return E_Mail(Value)
@@ -77,6 +77,31 @@ Public Class Verify
             Return ""
         Else
             Return "錯誤的身份證號碼！"
+        End If
+    End Function
+#End Region
+
+#Region "統一編號檢查"
+    Private Function CompanyID(ByVal Value As String) As String
+        Dim weight() As Integer = New Integer() {1, 2, 1, 2, 1, 2, 4, 1}
+        Dim check, product As Integer
+        Dim i As Integer
+
+        If Not Value Like "########" Then
+            Return "錯誤的統一編號！" & vbCrLf & vbCrLf & "(正確編碼：8碼數字)"
+        End If
+
+        ' Each digit times its weight; the tens and units digits of each product are added, so
+        ' 4 × 7 = 28 adds 10. Valid when the sum is divisible by 5, or, when the seventh digit is
+        ' 7, when the sum plus 1 is.
+        For i = 0 To 7
+            product = CInt(Value.Substring(i, 1)) * weight(i)
+            check += product \ 10 + product Mod 10
+        Next i
+        If check Mod 5 = 0 OrElse (Value.Substring(6, 1) = "7" AndAlso (check + 1) Mod 5 = 0) Then
+            Return ""
+        Else
+            Return "錯誤的統一編號！"
         End If
     End Function
 #End Region
