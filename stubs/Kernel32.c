@@ -62,10 +62,10 @@ static char *section_of(const char *l) {
     return *s == '[' && e ? trimmed(s + 1, e) : NULL;
 }
 
-/* The key of a "key=value" line, else NULL. */
+/* The key of a "key=value" line within a section, else NULL. */
 static char *key_of(const char *l) {
     const char *e = strchr(l, '=');
-    return e && *(l + strspn(l, " \t")) != '[' ? trimmed(l, e) : NULL;
+    return e ? trimmed(l, e) : NULL;
 }
 
 /* Whether got (freed here) is name; a NULL name matches any. */
