@@ -39,11 +39,13 @@ Public Class LibraryTests
     Public Sub WriteTxtAndReadText()
         Dim files As New ProFile
         Dim name As String = Path.GetTempFileName()
-        files.WriteTxt(name, "第一行", False)
-        files.WriteTxt(name, "第二行")
-        Assert.Equal("第一行" & Environment.NewLine & "第二行" & Environment.NewLine, File.ReadAllText(name, System.Text.Encoding.Default))
         File.WriteAllText(name, "一" & vbCrLf & vbCrLf & "三", System.Text.Encoding.Default)
         Assert.Equal({"一", "", "三"}, files.ReadText(name))
+        files.WriteTxt(name, "第一行", False)
+        files.WriteTxt(name, "second")
+        files.WriteTxt(name, "第三行", True)
+        Assert.Equal("第一行" & vbCrLf & "second" & vbCrLf & "第三行" & vbCrLf, File.ReadAllText(name, System.Text.Encoding.Default))
+        Assert.Equal({"第一行", "second", "第三行"}, files.ReadText(name))
         File.WriteAllText(name, "")
         Assert.Null(files.ReadText(name))
     End Sub

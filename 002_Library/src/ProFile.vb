@@ -140,10 +140,11 @@ Public Class ProFile
     ''' <param name="Append">是否是要附加的方式寫入，當為否時則為新增的方式處理</param>
     Public Sub WriteTxt(ByVal FileName As String, ByVal Message As String, Optional ByVal Append As Boolean = True)
         ' Append True adds to the end of the file and False overwrites it. Both write in the
-        ' system ANSI code page and end Message with a newline.
+        ' system ANSI code page and end Message with CR LF, the line end that ReadText splits at.
         Dim objText As System.IO.StreamWriter
         '指定檔案以 Append 的方式開啟
         objText = New System.IO.StreamWriter(FileName, Append, System.Text.Encoding.Default)
+        objText.NewLine = vbCrLf
         objText.WriteLine(Message)
         objText.Close()
     End Sub
