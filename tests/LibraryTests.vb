@@ -25,6 +25,7 @@ Public Class LibraryTests
         Assert.Equal("1111111111101111", Numbers.Carry("FFEF", 16, 2))
         Assert.Equal("00000000111111111110", Numbers.Carry("FFE", 16, 2, 20))
         Assert.Equal("7FF", Numbers.Carry("11111111111", 2, 16, 3))
+        Assert.Equal("A", Numbers.Carry("10", 10, 16))
     End Sub
 
     <Fact>
@@ -32,6 +33,8 @@ Public Class LibraryTests
         Assert.Equal("壹萬貳仟肆佰伍拾陸", Numbers.ConvertToNT("12456"))
         Assert.Equal("壹仟零伍", Numbers.ConvertToNT("1005"))
         Assert.Equal("壹佰萬", Numbers.ConvertToNT("1000000"))
+        Assert.Equal("壹億零壹", Numbers.ConvertToNT("100000001"))
+        Assert.Equal("壹億", Numbers.ConvertToNT("100000000"))
         Assert.Equal("123456789012345678901", Numbers.ConvertToNT("123456789012345678901"))
     End Sub
 
@@ -69,6 +72,7 @@ Public Class LibraryTests
         Assert.Equal("中", Text.SubByte(1, 2, "中A"))
         Assert.Equal("A ", Text.LeftByte("A中", 2))
         Assert.Equal("中", Text.RightByte("A中", 2))
+        Assert.Equal("A中", Text.RightByte("A中", 5))
     End Sub
 
     <Fact>
@@ -77,6 +81,7 @@ Public Class LibraryTests
         Assert.Equal("文字", Text.RightStr("中文字", 2))
         Assert.Equal(2S, Text.SubCount("aaa", "aa"))
         Assert.Equal("bc", Text.GetMidString("a[bc]d", "[", "]"))
+        Assert.Equal("c", Text.GetMidString("a]b[c]d", "[", "]"))
         Assert.Equal("007", Text.FormatString("7", "0", 3))
         Assert.Equal("700", Text.FormatString("7", "0", 3, Library.String.PadType.emPadRight))
     End Sub
@@ -84,6 +89,7 @@ Public Class LibraryTests
     <Fact>
     Public Sub CheckIDOfIDNumber()
         Assert.Equal("", Check.CheckID("A123456789", Verify.IDType.身份證字號))
+        Assert.Equal("", Check.CheckID("W123456789", Verify.IDType.身份證字號))
         Assert.Equal("錯誤的身份證號碼！", Check.CheckID("A123456788", Verify.IDType.身份證字號))
         Assert.Equal("身份證首碼不是英文字母！", Check.CheckID("1123456789", Verify.IDType.身份證字號))
         Assert.StartsWith("錯誤的身份證編碼！", Check.CheckID("A12345678", Verify.IDType.身份證字號))

@@ -122,8 +122,9 @@ Public Class Numeric
             lngTemp_BE = (lngTemp_BE \ NewCarry)
             strReturn = GetCode(CShort(lngMod)) & strReturn
 
+            ' A zero quotient is not written, so 10 in base 16 is "A", not "0A".
             If lngTemp_BE < NewCarry Then
-                strReturn = GetCode(CShort(lngTemp_BE)) & strReturn
+                If lngTemp_BE > 0 Then strReturn = GetCode(CShort(lngTemp_BE)) & strReturn
                 Exit Do
             End If
         Loop
@@ -191,14 +192,11 @@ Public Class Numeric
                     End Select
                     ' i counts zeros since the last nonzero digit. A zero at a group start still
                     ' writes the group unit while that group had a nonzero digit (i < 3), e.g.
-                    ' "1000000" gives "壹佰萬". An all-zero group writes "零" instead.
+                    ' "1000000" gives "壹佰萬". An all-zero group writes nothing, and the next
+                    ' nonzero digit writes the one "零", e.g. "100000001" gives "壹億零壹".
                     If strNum.Length - aryPoint(sngJ) = 0 Then
                         If sngWhereNum = 0 Then
-                            If i >= 3 Then
-                                strResult += "零"
-                            Else
-                                strResult += strUnit
-                            End If
+                            If i < 3 Then strResult += strUnit
                             i += 1
                         Else
                             ' A run of zeros before a nonzero digit collapses into one "零", e.g.
@@ -224,7 +222,7 @@ Public Class Numeric
                 End If
             Next sngJ
         Next sngI
-        ' Drop one trailing "零" left by zeros at the end. An empty Value returns "".
+        ' Drop a trailing "零", if any. An empty Value returns "".
         If strResult <> "" AndAlso strResult.Substring(strResult.Length - 1, 1) = "零" Then
             strResult = strResult.Substring(0, strResult.Length - 1)
         End If

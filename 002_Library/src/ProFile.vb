@@ -144,9 +144,12 @@ Public Class ProFile
         Dim objText As System.IO.StreamWriter
         '指定檔案以 Append 的方式開啟
         objText = New System.IO.StreamWriter(FileName, Append, System.Text.Encoding.Default)
-        objText.NewLine = vbCrLf
-        objText.WriteLine(Message)
-        objText.Close()
+        Try
+            objText.NewLine = vbCrLf
+            objText.WriteLine(Message)
+        Finally
+            objText.Close()
+        End Try
     End Sub
 #End Region
 
@@ -165,8 +168,11 @@ Public Class ProFile
         Dim strAllData() As String = Nothing
         'Open File
         objText = New System.IO.StreamReader(FileName, System.Text.Encoding.Default)   '所顯示的語系為系統語系
-        strline = objText.ReadToEnd
-        objText.Close()
+        Try
+            strline = objText.ReadToEnd
+        Finally
+            objText.Close()
+        End Try
         '取得所有資料
         For sngI = 0 To strline.Length - 1
             strWordBuffer = strline.Substring(sngI, 1)

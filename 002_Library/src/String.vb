@@ -101,8 +101,9 @@ Public Class [String]
         Return SubByte(0, Length, Value)
     End Function
     Public Function RightByte(ByVal Value As String, ByVal Length As Integer) As String
-        ' For example, RightByte("A中", 2) calls SubByte(1, 2, "A中") and gives "中".
-        Return SubByte(GetByte(Value) - Length, Length, Value)
+        ' For example, RightByte("A中", 2) calls SubByte(1, 2, "A中") and gives "中". A Length past
+        ' the start gives the whole string.
+        Return SubByte(Math.Max(GetByte(Value) - Length, 0), Length, Value)
     End Function
 
 #Region "LeftOf - 從左邊開始取出資料"
@@ -176,10 +177,10 @@ Public Class [String]
         Dim sngIndex1, sngIndex2 As Short
 
         sngIndex1 = CShort(Value.IndexOf(Char1))
-        sngIndex2 = CShort(Value.IndexOf(Char2))
+        sngIndex2 = CShort(Value.IndexOf(Char2, sngIndex1 + 1))
         If sngIndex1 <> -1 And sngIndex2 <> -1 Then
-            ' Uses the first occurrence of each marker and treats Char1 as one character, e.g.
-            ' GetMidString("a[bc]d", "[", "]") gives "bc".
+            ' Uses the first Char1 and the first Char2 after it, and treats Char1 as one character,
+            ' e.g. GetMidString("a[bc]d", "[", "]") gives "bc".
             Return Value.Substring(sngIndex1 + 1, sngIndex2 - 1 - sngIndex1)
         End If
         Return ""

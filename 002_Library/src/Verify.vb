@@ -55,15 +55,15 @@ Public Class Verify
             If strTemp.Length <> 9 Then
                 Return "錯誤的身份證編碼！" & vbCrLf & vbCrLf & "(正確編碼：1碼英文字母 + 9碼數字)"
             Else
-                If Not IsNumeric(strTemp) Then
+                If Not strTemp Like "#########" Then
                     Return "身份證後九碼不是全部為數字！"
                 End If
             End If
         End If
 
-        ' The letter becomes a two-digit code: its place in this sequence plus 9, so A is 10 and O
-        ' is 35.
-        lngID_Code = InStr("ABCDEFGHJKLMNPQRSTUVWXYZIO", strIDText) + 9
+        ' The letter becomes a two-digit code: its place in this sequence plus 9, so A is 10, W is
+        ' 32 and O is 35.
+        lngID_Code = InStr("ABCDEFGHJKLMNPQRSTUVXYWZIO", strIDText) + 9
         Value = CStr(lngID_Code) & strTemp
 
         ' Over the 11 digits, the first and last weigh 1 and the digits between weigh 9 down to 1.
@@ -133,8 +133,8 @@ Public Class Verify
                 strMsg = FieldName & "有兩個以上的 ）。" & vbCrLf
             End If
             If strMsg = "" Then
-                ' A "(" without ")" also fails here, because the missing one gives −1.
-                If Value.IndexOf("(") > Value.IndexOf(")") Then
+                ' A "(" without ")", or a ")" without "(", fails here too.
+                If Value.Split("("c).Length <> Value.Split(")"c).Length OrElse Value.IndexOf("(") > Value.IndexOf(")") Then
                     strMsg = FieldName & "中的左右小括號未對稱！"
                 End If
             End If
