@@ -127,19 +127,31 @@ Public Class FormTests
     End Sub
 
     <Fact>
-    Public Sub CompressRefusesMissingImageAndBadSizes()
+    Public Sub CompressRefusesMissingImageBadValuesAndFailedWrite()
         Using form As Form1 = NewForm()
             form.Button2.Enabled = True
             Assert.Equal("壓縮圖檔", Answer(form, form.Button2))
         End Using
-        For Each size As String() In {({"", "600"}), ({"800", "abc"}), ({"2000", "1500"})}
+        For Each size As String() In {({"", "600", "100"}), ({"800", "abc", "100"}), ({"2000", "1500", "100"}), ({"800", "600", ""})}
             Using form As Form1 = OpenImage()
                 form.txtNWidth.Text = size(0)
                 form.txtNHeight.Text = size(1)
+                form.txtPercent.Text = size(2)
                 Assert.NotNull(Answer(form, form.Button2))
                 Assert.Equal("", form.txtNSize.Text)
             End Using
         Next
+        ' A folder in the temp file's place makes writing it fail.
+        File.Delete(TempFile)
+        Directory.CreateDirectory(TempFile)
+        Try
+            Using form As Form1 = OpenImage()
+                Assert.NotNull(Answer(form, form.Button2))
+                Assert.Equal("", form.txtNSize.Text)
+            End Using
+        Finally
+            Directory.Delete(TempFile)
+        End Try
     End Sub
 
     <Fact>

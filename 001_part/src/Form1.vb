@@ -49,7 +49,7 @@ Public Class Form1
         txtOriFile.Text = strFile
         Dim strType As String = Path.GetExtension(strFile)
         '設定預設為壓縮後的檔案檔名,用檔案原本的附檔名
-        txtNewFile.Text = strFile.Replace(strType, "_s" & strType)
+        txtNewFile.Text = strFile.Substring(0, strFile.Length - strType.Length) & "_s" & strType
 
         txtOWidth.Text = iWidthOld
         txtOHeight.Text = iHeightOld
@@ -118,6 +118,7 @@ Public Class Form1
         ElseIf Not IsNumeric(txtNHeight.Text) Then
             MSG &= "所輸入新的高度不是一個正確的數字！" & vbCrLf
         End If
+        If Not IsNumeric(txtPercent.Text) Then MSG &= "所輸入的壓縮品質不是一個正確的數字！" & vbCrLf
 
         If MSG <> "" Then
             MsgBox(MSG, MsgBoxStyle.Critical)
@@ -252,8 +253,7 @@ Public Class Form1
         Dim codEc As System.Drawing.Imaging.ImageCodecInfo = GetEncoder(System.Drawing.Imaging.ImageFormat.Jpeg)
         Dim qualityEncoder As System.Drawing.Imaging.Encoder = System.Drawing.Imaging.Encoder.Quality
         Dim encoderParameters As New System.Drawing.Imaging.EncoderParameters(1)
-        ' Button2_Click does not check txtPercent, so it must hold a whole number here. Its
-        ' designer default is 100.
+        ' Button2_Click has checked that txtPercent holds a number. Its designer default is 100.
         Dim qualityParameter As New System.Drawing.Imaging.EncoderParameter(qualityEncoder, CLng(txtPercent.Text))
 
         msTempFile = Application.StartupPath & "\Temp" & IO.Path.GetExtension(txtOriFile.Text)
@@ -286,6 +286,7 @@ Public Class Form1
             moThImage.Save(msTempFile, codEc, encoderParameters)
         Catch ex As Exception
             MsgBox(ex.Message)
+            Exit Sub
         End Try
 
         '結果檔案大小
@@ -300,7 +301,8 @@ Public Class Form1
         End If
 
         '取的暫存的檔案大小來設定預覽視窗大小
-        If moThImage.Width >= 500 Then
+        iResultNewHeight = moThImage.Width : iTempWidth = moThImage.Height
+        If moThImage.Width >= 500 Or moThImage.Height > 375 Then
             iResultNewHeight = 500
             iTempWidth = CInt(iHeightNew / iWidthNew * iResultNewHeight)
             If iTempWidth > 375 Then
@@ -376,10 +378,13 @@ Public Class Form1
         Dim objStr As System.IO.Stream
         Dim MyBitmap As Bitmap
 
-        ' The stream is closed before returning, so no handle stays open on the file and it can
-        ' later be moved or deleted.
+        ' The file stream is closed before returning, so no handle stays open on the file and it can
+        ' later be moved or deleted. The image reads from a copy in memory, which stays open with it.
         objStr = New System.IO.FileStream(PhotoName, FileMode.Open, FileAccess.Read)
-        MyBitmap = Image.FromStream(objStr, True, True)
+        Dim objMemory As New System.IO.MemoryStream
+        objStr.CopyTo(objMemory)
+        objMemory.Position = 0
+        MyBitmap = Image.FromStream(objMemory, True, True)
 
         objStr.Close()
         objStr.Dispose()
