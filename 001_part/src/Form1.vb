@@ -160,19 +160,18 @@ Public Class Form1
     ''' <summary>
     ''' Scales the image so it covers the whole requested box, then crops the overshoot from the
     ''' centre. From 1600 x 1200 to 600 x 600, the scaled height at width 600 is 1200 * 600 / 1600 =
-    ''' 450. Through the rest of this method, iResultNewHeight holds the scaled width and iTempWidth
-    ''' holds the scaled height.
+    ''' 450.
     ''' </summary>
     Private Sub zsZipImage()
         Dim iWidthOld As Integer = CInt(txtOWidth.Text)
         Dim iHeightOld As Integer = CInt(txtOHeight.Text)
         Dim iWidthNew As Integer = CInt(txtNWidth.Text)
         Dim iHeightNew As Integer = CInt(txtNHeight.Text)
-        Dim iTempWidth As Integer = CInt(iHeightOld * iWidthNew / iWidthOld)
+        Dim iScaledHeight As Integer = CInt(iHeightOld * iWidthNew / iWidthOld)
 
-        Dim iResultNewWidth As Integer
-        Dim iResultNewHeight As Integer
-        Dim iNewHeight As Integer
+        Dim iCropLeft As Integer
+        Dim iScaledWidth As Integer
+        Dim iCropTop As Integer
         Dim moGraphics As Graphics '畫板
         Dim moNewBitmap As Bitmap '新圖片
         Dim moSolidBrush As SolidBrush '空白畫筆
@@ -181,15 +180,15 @@ Public Class Form1
         Dim rect As Rectangle
 
         '設定圖片成為最大的寬度
-        If iTempWidth < iHeightNew Then
-            iTempWidth = iHeightNew
-            iResultNewHeight = CInt(iWidthOld * iHeightNew / iHeightOld)
+        If iScaledHeight < iHeightNew Then
+            iScaledHeight = iHeightNew
+            iScaledWidth = CInt(iWidthOld * iHeightNew / iHeightOld)
         Else
-            iResultNewHeight = iWidthNew
+            iScaledWidth = iWidthNew
         End If
 
-        iResultNewWidth = 0
-        iNewHeight = 0
+        iCropLeft = 0
+        iCropTop = 0
 
         '過度圖片
         Dim oSTempImage As Image = New Bitmap(moImage)
@@ -197,26 +196,26 @@ Public Class Form1
         Dim moNewBitmap1 As Bitmap
 
         '建立過度圖片
-        moThImage = oSTempImage.GetThumbnailImage(iResultNewHeight, iTempWidth, Nothing, Me.Handle)
+        moThImage = oSTempImage.GetThumbnailImage(iScaledWidth, iScaledHeight, Nothing, Me.Handle)
         oSTempImage = moThImage
 
         ' Crops only when a side overshoots the requested size; otherwise the scaled image is used
         ' as is.
-        If iResultNewHeight > iWidthNew Or iTempWidth > iHeightNew Then
-            If iResultNewHeight > iWidthNew Then
+        If iScaledWidth > iWidthNew Or iScaledHeight > iHeightNew Then
+            If iScaledWidth > iWidthNew Then
                 ' Centres the crop. In the example above, the x offset is (800 - 600) / 2 = 100
                 ' and the y offset stays 0.
-                iResultNewWidth = CInt(Val((iResultNewHeight - iWidthNew) / 2))
+                iCropLeft = CInt((iScaledWidth - iWidthNew) / 2)
             End If
-            If iTempWidth > iHeightNew Then
-                iNewHeight = CInt(Val((iTempWidth - iHeightNew) / 2))
+            If iScaledHeight > iHeightNew Then
+                iCropTop = CInt((iScaledHeight - iHeightNew) / 2)
             End If
-            rect = New Rectangle(iResultNewWidth, iNewHeight, iWidthNew, iHeightNew)
-            moNewBitmap = New Bitmap(iResultNewHeight, iTempWidth)
+            rect = New Rectangle(iCropLeft, iCropTop, iWidthNew, iHeightNew)
+            moNewBitmap = New Bitmap(iScaledWidth, iScaledHeight)
 
             '取得圖片
             moGraphics = Graphics.FromImage(moNewBitmap)
-            moGraphics.DrawImage(oSTempImage, 0, 0, iResultNewHeight, iTempWidth)
+            moGraphics.DrawImage(oSTempImage, 0, 0, iScaledWidth, iScaledHeight)
 
             '裁切指定大小
             '裁切前
@@ -230,14 +229,14 @@ Public Class Form1
             moGraphics.DrawImage(moNewBitmap1, iWidthNew, iHeightNew)
             oSTempImage = moNewBitmap1
         Else
-            moNewBitmap = New Bitmap(iResultNewHeight, iTempWidth)
+            moNewBitmap = New Bitmap(iScaledWidth, iScaledHeight)
             moGraphics = Graphics.FromImage(moNewBitmap)
-            moGraphics.DrawImage(oSTempImage, 0, 0, iResultNewHeight, iTempWidth)
+            moGraphics.DrawImage(oSTempImage, 0, 0, iScaledWidth, iScaledHeight)
             oSTempImage = moNewBitmap
         End If
 
         'moNewBitmap1 的大小和 moNewBitmap 一樣
-        moNewBitmap1 = New Bitmap(CInt(oSTempImage.Width), CInt(oSTempImage.Height), Imaging.PixelFormat.Format32bppPArgb)
+        moNewBitmap1 = New Bitmap(oSTempImage.Width, oSTempImage.Height, Imaging.PixelFormat.Format32bppPArgb)
         moGraphics2 = Graphics.FromImage(moNewBitmap1)
 
         rect = New Rectangle(0, 0, oSTempImage.Width, oSTempImage.Height)
@@ -250,7 +249,7 @@ Public Class Form1
 
         ' The result is always encoded as JPEG, whatever the source extension, while the temp file
         ' keeps the original extension.
-        Dim codEc As System.Drawing.Imaging.ImageCodecInfo = GetEncoder(System.Drawing.Imaging.ImageFormat.Jpeg)
+        Dim codec As System.Drawing.Imaging.ImageCodecInfo = GetEncoder(System.Drawing.Imaging.ImageFormat.Jpeg)
         Dim qualityEncoder As System.Drawing.Imaging.Encoder = System.Drawing.Imaging.Encoder.Quality
         Dim encoderParameters As New System.Drawing.Imaging.EncoderParameters(1)
         ' Button2_Click has checked that txtPercent holds a number. Its designer default is 100.
@@ -283,7 +282,7 @@ Public Class Form1
         If File.Exists(msTempFile) Then File.Delete(msTempFile)
 
         Try
-            moThImage.Save(msTempFile, codEc, encoderParameters)
+            moThImage.Save(msTempFile, codec, encoderParameters)
         Catch ex As Exception
             MsgBox(ex.Message)
             Exit Sub
@@ -301,19 +300,19 @@ Public Class Form1
         End If
 
         '取的暫存的檔案大小來設定預覽視窗大小
-        iResultNewHeight = moThImage.Width : iTempWidth = moThImage.Height
+        iScaledWidth = moThImage.Width : iScaledHeight = moThImage.Height
         If moThImage.Width >= 500 Or moThImage.Height > 375 Then
-            iResultNewHeight = 500
-            iTempWidth = CInt(iHeightNew / iWidthNew * iResultNewHeight)
-            If iTempWidth > 375 Then
-                iTempWidth = 375
-                iResultNewHeight = CInt(iWidthNew / iHeightNew * iTempWidth)
+            iScaledWidth = 500
+            iScaledHeight = CInt(iHeightNew / iWidthNew * iScaledWidth)
+            If iScaledHeight > 375 Then
+                iScaledHeight = 375
+                iScaledWidth = CInt(iWidthNew / iHeightNew * iScaledHeight)
             End If
         End If
-        PictureBox2.Width = iResultNewHeight
-        PictureBox2.Height = iTempWidth
-        PictureBox2.Left = (500 - iResultNewHeight) / 2
-        PictureBox2.Top = (375 - iTempWidth) / 2
+        PictureBox2.Width = iScaledWidth
+        PictureBox2.Height = iScaledHeight
+        PictureBox2.Left = (500 - iScaledWidth) / 2
+        PictureBox2.Top = (375 - iScaledHeight) / 2
         ' Reloading from the saved file makes the preview show the encoded result at the chosen
         ' quality.
         PictureBox2.Image = zfGetBitmapByStream(msTempFile)
@@ -336,7 +335,6 @@ Public Class Form1
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
         Dim iResult As MsgBoxResult = MsgBoxResult.Yes
-        Dim moImage As Image
 
         If PictureBox2.Image Is Nothing Then
             MsgBox("尚未執行「壓縮圖檔」的動作，無法儲存圖檔！", MsgBoxStyle.Critical, "儲存圖檔")
@@ -358,8 +356,7 @@ Public Class Form1
                 ' Else branch and writes the preview image.
                 File.Move(msTempFile, txtNewFile.Text)
             Else
-                moImage = PictureBox2.Image
-                moImage.Save(txtNewFile.Text)
+                PictureBox2.Image.Save(txtNewFile.Text)
             End If
 
             Try

@@ -95,7 +95,6 @@ Public Class Numeric
         Dim strWord As String                     '每一個資料的位數    
         Dim strReturn As String                   '回傳資料
         Dim lngMod As Long = 0L                   '餘數
-        Dim lngTemp_BE As Long = 0L               '數字
 
         lngTemp = 0                                 '暫存資料初始化
         strReturn = ""                              '回傳資料初始化
@@ -114,17 +113,15 @@ Public Class Numeric
                 Return ""
             End If
         Next sngI
-        ' Work on a copy so lngTemp keeps the decimal value.
-        lngTemp_BE = lngTemp
         '將十進制數字換算成所要求的進制
         Do
-            lngMod = lngTemp_BE Mod NewCarry
-            lngTemp_BE = (lngTemp_BE \ NewCarry)
+            lngMod = lngTemp Mod NewCarry
+            lngTemp = (lngTemp \ NewCarry)
             strReturn = GetCode(CShort(lngMod)) & strReturn
 
             ' A zero quotient is not written, so 10 in base 16 is "A", not "0A".
-            If lngTemp_BE < NewCarry Then
-                If lngTemp_BE > 0 Then strReturn = GetCode(CShort(lngTemp_BE)) & strReturn
+            If lngTemp < NewCarry Then
+                If lngTemp > 0 Then strReturn = GetCode(CShort(lngTemp)) & strReturn
                 Exit Do
             End If
         Loop
